@@ -256,7 +256,7 @@ Module TRNModule
         Dim Pos As Integer
         Dim FilePrefix As String
         Dim LocalFileName As String = FullPathFileName ' morph prescribed string into a doctored output
-        Pos = LocalFileName.LastIndexOf("\")
+        Pos = LocalFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If Pos < 0 Then
             FilePrefix = LocalFileName.Substring(0)
         Else
@@ -297,7 +297,7 @@ Module TRNModule
         Dim DropDirectory As String
         Dim LocalFileName As String = FullPathFileName ' morph prescribed string into a doctored output
         ' For example, "C:\Tools\trn.exe" gives "C:\Tools" with no trailing backslash.
-        Pos = LocalFileName.LastIndexOf("\")
+        Pos = LocalFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If Pos < 0 Then ' no backslashes
             DropDirectory = LocalFileName.Substring(0)
         Else

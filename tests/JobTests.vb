@@ -1,0 +1,80 @@
+' One test a job, through the default TRNMirror form and TRNModule as the program joins them.
+Module JobTests
+    Public Sub StartReadsTheIniOrTakesDefaults()
+        Form.Show()
+        Check(Form.N1MMDirTextBox.Text = Path.GetDirectoryName(Application.ExecutablePath), "no INI: the exe's folder is the source")
+        Check(Form.TRNFileSystemWatcher.Filter = "*.TRN" AndAlso Form.EventRadioButton.Checked AndAlso Not Form.StartButton.Enabled, "no INI: *.TRN, event mode, Start disabled")
+        CloseForm()
+        Dim source = MakeDir("source"), mirror = MakeDir("mirror")
+        WriteIni(source, mirror, True, 3, False)
+        Form.Show()
+        Check(Form.N1MMDirTextBox.Text = source AndAlso Form.MirrorDirTextBox.Text = mirror, "folders from the INI")
+        Check(Form.TimeRadioButton.Checked AndAlso Form.TimeNumericUpDown.Value = 7 AndAlso Form.VersionNumericUpDown.Value = 3, "trigger, minutes and mirrors from the INI")
+        Check(Form.StartButton.Enabled AndAlso Not Form.PauseButton.Enabled, "ready to start")
+    End Sub
+
+    Public Sub StartSavesTheSettingsAndLocksTheControls()
+        WriteIni(MakeDir("source"), MakeDir("mirror"), False, 3, False)
+        Form.Show()
+        Form.VersionNumericUpDown.Value = 5
+        Form.StartButton.PerformClick()
+        Check(ReadIniValue(IniPath, "Settings", "Mirrors") = "5", "trn_mirror.ini holds the current settings")
+        Check(Not Form.StartButton.Enabled AndAlso Form.PauseButton.Enabled AndAlso Not Form.TriggerPanel.Enabled AndAlso Not Form.BrowseN1MMDirButton.Enabled, "controls locked")
+        Check(Form.MirrorFileNameTextBox.Text = "Watching for any *.TRN file to change...", "status")
+    End Sub
+
+    Public Sub EventMirroringKeepsNumberedCopies()
+        Dim source = MakeDir("source"), mirror = MakeDir("mirror"), trn = Path.Combine(source, "X.TRN")
+        File.WriteAllText(trn, "log" & vbLf)
+        WriteIni(source, mirror, False, 2, False)
+        Form.Show()
+        Form.StartButton.PerformClick()
+        For n = 1 To 3
+            Check(AppendAndWaitFor(trn, Path.Combine(mirror, "X(" & n & ").TRN")), "X(" & n & ").TRN")
+        Next
+        Check(File.ReadAllText(Path.Combine(mirror, "X(3).TRN")) = File.ReadAllText(trn), "the copy holds the file")
+        Check(ReadIniValue(Path.Combine(mirror, "X(0).ini"), "Settings", "Versions") = "3", "X(0).ini holds Versions=3")
+        Check(Not File.Exists(Path.Combine(mirror, "X(1).TRN")) AndAlso File.Exists(Path.Combine(mirror, "X(2).TRN")), "two copies kept")
+    End Sub
+
+    Public Sub TimedMirroringCopiesOnlyAChangedFile()
+        Dim source = MakeDir("source"), mirror = MakeDir("mirror"), trn = Path.Combine(source, "X.TRN")
+        File.WriteAllText(trn, "log" & vbLf)
+        WriteIni(source, mirror, True, 2, False)
+        Form.Show()
+        Form.StartButton.PerformClick()
+        Check(Form.TriggerTimer.Interval = 7 * 60000 AndAlso Form.MirrorFileNameTextBox.Text = "Waiting for 7 minute timer to expire...", "a 7 minute timer")
+        File.AppendAllText(trn, "QSO" & vbLf)
+        Check(WaitFor(Function() TRNFileChanged), "the watcher saw the change")
+        Form.TriggerTimer.Interval = 100 ' the test does not wait the 7 minutes
+        Check(WaitFor(Function() File.Exists(Path.Combine(mirror, "X(1).TRN"))), "a tick copies the changed file")
+        Check(Form.TriggerTimer.Enabled AndAlso Form.TriggerTimer.Interval = 7 * 60000, "the timer is armed again")
+        Form.TriggerTimer.Interval = 100
+        Check(WaitFor(Function() Form.VersionNumberTextBox.Text.EndsWith("(no change in last 1 timed intervals)")), "a tick with no change")
+        Check(Not File.Exists(Path.Combine(mirror, "X(2).TRN")), "and no copy")
+    End Sub
+
+    Public Sub PauseHoldsCopiesAndStartCarriesTheNumberingOn()
+        Dim source = MakeDir("source"), mirror = MakeDir("mirror"), trn = Path.Combine(source, "X.TRN")
+        File.WriteAllText(trn, "log" & vbLf)
+        WriteIni(source, mirror, False, 0, False)
+        Form.Show()
+        Form.StartButton.PerformClick()
+        Check(AppendAndWaitFor(trn, Path.Combine(mirror, "X(1).TRN")), "X(1).TRN")
+        Form.PauseButton.PerformClick()
+        Check(Not AppendAndWaitFor(trn, Path.Combine(mirror, "X(2).TRN"), 1), "no copy while paused")
+        Form.StartButton.PerformClick()
+        Check(AppendAndWaitFor(trn, Path.Combine(mirror, "X(2).TRN")), "numbering carried on from X(0).ini")
+        Check(File.Exists(Path.Combine(mirror, "X(1).TRN")), "0 keeps all copies")
+    End Sub
+
+    Public Sub AutoStartFromTheIni()
+        WriteIni(MakeDir("source"), MakeDir("mirror"), False, 2, True, True)
+        Dim shownAs As FormWindowState
+        AddHandler Form.Shown, Sub() shownAs = Form.WindowState ' Xvfb has no window manager to keep it so
+        Form.Show()
+        Check(Not Form.StartButton.Enabled AndAlso Form.PauseButton.Enabled, "started with no click")
+        Check(Form.MirrorFileNameTextBox.Text = "Watching for any *.TRN file to change...", "watching")
+        Check(shownAs = FormWindowState.Minimized, "shown minimized")
+    End Sub
+End Module
