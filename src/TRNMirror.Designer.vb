@@ -48,6 +48,7 @@ Partial Class TRNMirror
         Me.RecentMirrorLabel = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.TRNFileSystemWatcher = New System.IO.FileSystemWatcher()
+        Me.OnlineHelpButton = New System.Windows.Forms.Button()
         Me.TriggerPanel.SuspendLayout()
         CType(Me.TimeNumericUpDown, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.VersionNumericUpDown, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -272,11 +273,22 @@ Partial Class TRNMirror
         Me.TRNFileSystemWatcher.NotifyFilter = System.IO.NotifyFilters.Size
         Me.TRNFileSystemWatcher.SynchronizingObject = Me
         '
+        'OnlineHelpButton
+        '
+        Me.OnlineHelpButton.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.OnlineHelpButton.Location = New System.Drawing.Point(25, 326)
+        Me.OnlineHelpButton.Name = "OnlineHelpButton"
+        Me.OnlineHelpButton.Size = New System.Drawing.Size(95, 29)
+        Me.OnlineHelpButton.TabIndex = 19
+        Me.OnlineHelpButton.Text = "Online Help"
+        Me.OnlineHelpButton.UseVisualStyleBackColor = True
+        '
         'TRNMirror
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(464, 364)
+        Me.Controls.Add(Me.OnlineHelpButton)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.RecentMirrorLabel)
         Me.Controls.Add(Me.PauseButton)
@@ -330,5 +342,6 @@ Partial Class TRNMirror
     Friend WithEvents RecentMirrorLabel As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents TRNFileSystemWatcher As System.IO.FileSystemWatcher
+    Friend WithEvents OnlineHelpButton As System.Windows.Forms.Button
 
 End Class

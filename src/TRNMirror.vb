@@ -296,7 +296,7 @@ Public Class TRNMirror
 
   End Sub
 
-  Private Sub OnlineHelpButton_Click(sender As Object, e As System.EventArgs)
+  Private Sub OnlineHelpButton_Click(sender As Object, e As System.EventArgs) Handles OnlineHelpButton.Click
     ' Opens the online documentation page
     Process.Start("http://www.belvovo.com/tiki-index.php?page=TRN+Mirror+Utility+Documentation")
   End Sub

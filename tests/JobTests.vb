@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ' One test a job, through the default TRNMirror form and TRNModule as the program joins them.
 Module JobTests
     Public Sub StartReadsTheIniOrTakesDefaults()
@@ -76,5 +78,26 @@ Module JobTests
         Check(Not Form.StartButton.Enabled AndAlso Form.PauseButton.Enabled, "started with no click")
         Check(Form.MirrorFileNameTextBox.Text = "Watching for any *.TRN file to change...", "watching")
         Check(shownAs = FormWindowState.Minimized, "shown minimized")
+    End Sub
+
+    ' Mono runs an address given to Process.Start as a path below the current folder first, so
+    ' a script there shows that the button handed the handler's address on.
+    Public Sub OnlineHelpHandsTheAddressToProcessStart()
+        Dim handler = GetType(TRNMirror).GetMethod("OnlineHelpButton_Click", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim il = handler.GetMethodBody().GetILAsByteArray()
+        Dim address = handler.Module.ResolveString(BitConverter.ToInt32(il, Array.IndexOf(il, CByte(&H72)) + 1)) ' ldstr's operand
+        Dim script = Path.Combine(WorkDir, address), ran = Path.Combine(WorkDir, "ran")
+        Directory.CreateDirectory(Path.GetDirectoryName(script))
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "touch '" & ran & "'" & vbLf)
+        Process.Start("chmod", "+x """ & script & """").WaitForExit()
+        Dim here = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(WorkDir)
+        Try
+            Form.Show()
+            Form.OnlineHelpButton.PerformClick()
+            Check(address.StartsWith("http://") AndAlso WaitFor(Function() File.Exists(ran)), "the help address was started")
+        Finally
+            Directory.SetCurrentDirectory(here)
+        End Try
     End Sub
 End Module
