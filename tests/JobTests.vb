@@ -2,6 +2,13 @@ Imports System.Reflection
 
 ' One test a job, through the default TRNMirror form and TRNModule as the program joins them.
 Module JobTests
+    Public Sub TheProgramOpensItsWindow()
+        Dim program = Process.Start(New ProcessStartInfo("mono", """" & GetType(TRNMirror).Assembly.Location & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim running = Not program.WaitForExit(3000)
+        If running Then program.Kill()
+        Check(running AndAlso program.StandardError.ReadToEnd() = "", "the program runs with no exception")
+    End Sub
+
     Public Sub StartReadsTheIniOrTakesDefaults()
         Form.Show()
         Check(Form.N1MMDirTextBox.Text = Path.GetDirectoryName(Application.ExecutablePath), "no INI: the exe's folder is the source")
@@ -26,48 +33,36 @@ Module JobTests
     End Sub
 
     Public Sub EventMirroringKeepsNumberedCopies()
-        Dim source = MakeDir("source"), mirror = MakeDir("mirror"), trn = Path.Combine(source, "X.TRN")
-        File.WriteAllText(trn, "log" & vbLf)
-        WriteIni(source, mirror, False, 2, False)
-        Form.Show()
-        Form.StartButton.PerformClick()
+        StartMirroring(False, 2)
         For n = 1 To 3
-            Check(AppendAndWaitFor(trn, Path.Combine(mirror, "X(" & n & ").TRN")), "X(" & n & ").TRN")
+            Check(AppendAndWaitFor(MirrorCopy(n)), "X(" & n & ").TRN")
         Next
-        Check(File.ReadAllText(Path.Combine(mirror, "X(3).TRN")) = File.ReadAllText(trn), "the copy holds the file")
-        Check(ReadIniValue(Path.Combine(mirror, "X(0).ini"), "Settings", "Versions") = "3", "X(0).ini holds Versions=3")
-        Check(Not File.Exists(Path.Combine(mirror, "X(1).TRN")) AndAlso File.Exists(Path.Combine(mirror, "X(2).TRN")), "two copies kept")
+        Check(File.ReadAllText(MirrorCopy(3)) = File.ReadAllText(Trn), "the copy holds the file")
+        Check(ReadIniValue(Path.Combine(Mirror, "X(0).ini"), "Settings", "Versions") = "3", "X(0).ini holds Versions=3")
+        Check(Not File.Exists(MirrorCopy(1)) AndAlso File.Exists(MirrorCopy(2)), "two copies kept")
     End Sub
 
     Public Sub TimedMirroringCopiesOnlyAChangedFile()
-        Dim source = MakeDir("source"), mirror = MakeDir("mirror"), trn = Path.Combine(source, "X.TRN")
-        File.WriteAllText(trn, "log" & vbLf)
-        WriteIni(source, mirror, True, 2, False)
-        Form.Show()
-        Form.StartButton.PerformClick()
+        StartMirroring(True, 2)
         Check(Form.TriggerTimer.Interval = 7 * 60000 AndAlso Form.MirrorFileNameTextBox.Text = "Waiting for 7 minute timer to expire...", "a 7 minute timer")
-        File.AppendAllText(trn, "QSO" & vbLf)
+        File.AppendAllText(Trn, "QSO" & vbLf)
         Check(WaitFor(Function() TRNFileChanged), "the watcher saw the change")
         Form.TriggerTimer.Interval = 100 ' the test does not wait the 7 minutes
-        Check(WaitFor(Function() File.Exists(Path.Combine(mirror, "X(1).TRN"))), "a tick copies the changed file")
+        Check(WaitFor(Function() File.Exists(MirrorCopy(1))), "a tick copies the changed file")
         Check(Form.TriggerTimer.Enabled AndAlso Form.TriggerTimer.Interval = 7 * 60000, "the timer is armed again")
         Form.TriggerTimer.Interval = 100
         Check(WaitFor(Function() Form.VersionNumberTextBox.Text.EndsWith("(no change in last 1 timed intervals)")), "a tick with no change")
-        Check(Not File.Exists(Path.Combine(mirror, "X(2).TRN")), "and no copy")
+        Check(Not File.Exists(MirrorCopy(2)), "and no copy")
     End Sub
 
     Public Sub PauseHoldsCopiesAndStartCarriesTheNumberingOn()
-        Dim source = MakeDir("source"), mirror = MakeDir("mirror"), trn = Path.Combine(source, "X.TRN")
-        File.WriteAllText(trn, "log" & vbLf)
-        WriteIni(source, mirror, False, 0, False)
-        Form.Show()
-        Form.StartButton.PerformClick()
-        Check(AppendAndWaitFor(trn, Path.Combine(mirror, "X(1).TRN")), "X(1).TRN")
+        StartMirroring(False, 0)
+        Check(AppendAndWaitFor(MirrorCopy(1)), "X(1).TRN")
         Form.PauseButton.PerformClick()
-        Check(Not AppendAndWaitFor(trn, Path.Combine(mirror, "X(2).TRN"), 1), "no copy while paused")
+        Check(Not AppendAndWaitFor(MirrorCopy(2), 1), "no copy while paused")
         Form.StartButton.PerformClick()
-        Check(AppendAndWaitFor(trn, Path.Combine(mirror, "X(2).TRN")), "numbering carried on from X(0).ini")
-        Check(File.Exists(Path.Combine(mirror, "X(1).TRN")), "0 keeps all copies")
+        Check(AppendAndWaitFor(MirrorCopy(2)), "numbering carried on from X(0).ini")
+        Check(File.Exists(MirrorCopy(1)), "0 keeps all copies")
     End Sub
 
     Public Sub AutoStartFromTheIni()

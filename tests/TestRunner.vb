@@ -2,7 +2,7 @@
 ' program's own code, and prints "N passed, N failed".
 Module TestRunner
     Public ReadOnly IniPath As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "trn_mirror.ini")
-    Public WorkDir As String
+    Public WorkDir, Trn, Mirror As String
 
     Function Main() As Integer
         Dim passed = 0, failed = 0
@@ -56,10 +56,24 @@ Module TestRunner
 
     ' Appends to the TRN file once events from the last change are past the 250 ms hold-off, then
     ' waits for the numbered copy.
-    Function AppendAndWaitFor(trn As String, copy As String, Optional seconds As Double = 10) As Boolean
+    Function AppendAndWaitFor(copy As String, Optional seconds As Double = 10) As Boolean
         WaitFor(Function() False, 0.3)
-        File.AppendAllText(trn, "QSO" & vbLf)
+        File.AppendAllText(Trn, "QSO" & vbLf)
         Return WaitFor(Function() File.Exists(copy), seconds)
+    End Function
+
+    ' Opens the form on a new source folder holding X.TRN and a new mirror folder, and presses Start.
+    Sub StartMirroring(timeBased As Boolean, mirrors As Integer)
+        Trn = Path.Combine(MakeDir("source"), "X.TRN")
+        Mirror = MakeDir("mirror")
+        File.WriteAllText(Trn, "log" & vbLf)
+        WriteIni(Path.GetDirectoryName(Trn), Mirror, timeBased, mirrors, False)
+        Form.Show()
+        Form.StartButton.PerformClick()
+    End Sub
+
+    Function MirrorCopy(n As Integer) As String
+        Return Path.Combine(Mirror, "X(" & n & ").TRN")
     End Function
 
     Function MakeDir(name As String) As String
