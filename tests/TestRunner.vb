@@ -6,7 +6,7 @@ Module TestRunner
 
     Function Main() As Integer
         Dim passed = 0, failed = 0
-        For Each test In GetType(JobTests).GetMethods().Concat(GetType(RuleTests).GetMethods()).Where(Function(m) m.IsStatic AndAlso m.DeclaringType IsNot GetType(Object))
+        For Each test In GetType(JobTests).GetMethods().Concat(GetType(RuleTests).GetMethods()).Where(Function(m) m.IsStatic)
             WorkDir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "trnmirror-" & Guid.NewGuid().ToString("N"))).FullName
             File.Delete(IniPath)
             Try
