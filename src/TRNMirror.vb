@@ -27,9 +27,9 @@ Public Class TRNMirror
     If ((Me.MirrorDirTextBox.Text <> "") And (Me.N1MMDirTextBox.Text <> "")) Then
       Me.StartButton.Enabled = True
       Me.PauseButton.Enabled = False
-      ' PerformClick raises Click only on an enabled button, so Start is enabled first. Auto-start
-      ' then goes through the same path as a user click.
-      If (AutoStartINI = True) Then Me.StartButton.PerformClick()
+      ' PerformClick raises no Click while the form is not yet visible, so auto-start calls the
+      ' Start handler itself, the same path as a user click.
+      If (AutoStartINI = True) Then StartButton_Click(Me.StartButton, EventArgs.Empty)
     Else
       Me.StartButton.Enabled = False ' Indicates that the form isn't ready to run yet
       Me.PauseButton.Enabled = False
@@ -288,11 +288,11 @@ Public Class TRNMirror
 
   ''' <summary>
   ''' Setting Path is also how directories loaded from the INI reach the watcher. FileSystemWatcher
-  ''' rejects a non-empty path that does not exist, so this assignment can throw.
+  ''' rejects a path that does not exist, so such a path is not handed on.
   ''' </summary>
   Private Sub N1MMDirTextBox_TextChanged(sender As Object, e As System.EventArgs) Handles N1MMDirTextBox.TextChanged
     ' set the directory path variable - the Watcher takes a string path, not a dirInfo object
-    TRNFileSystemWatcher.Path = N1MMDirTextBox.Text
+    If System.IO.Directory.Exists(N1MMDirTextBox.Text) Then TRNFileSystemWatcher.Path = N1MMDirTextBox.Text
 
   End Sub
 

@@ -111,7 +111,7 @@ Module TRNModule
                 TRNMirror.WindowState = FormWindowState.Minimized
             End If
 
-            TRNMirror.TRNFileSystemWatcher.Path = TRNMirror.N1MMDirTextBox.Text
+            If Directory.Exists(TRNMirror.N1MMDirTextBox.Text) Then TRNMirror.TRNFileSystemWatcher.Path = TRNMirror.N1MMDirTextBox.Text
 
         Else
 
@@ -129,7 +129,7 @@ Module TRNModule
 
         ' standard action to start monitoring whatever the folder is.  
 
-        TRNMirror.TRNFileSystemWatcher.Path = TRNMirror.N1MMDirTextBox.Text ' set up to monitor this path
+        If Directory.Exists(TRNMirror.N1MMDirTextBox.Text) Then TRNMirror.TRNFileSystemWatcher.Path = TRNMirror.N1MMDirTextBox.Text ' set up to monitor this path
     End Sub
 
     Public Sub ReadIniVersionCount(ByVal INIFileName As String) ' only reads the revision counter. Otherwise, rewrite the INI file from the base values.

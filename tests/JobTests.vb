@@ -20,6 +20,11 @@ Module JobTests
         Check(Form.N1MMDirTextBox.Text = source AndAlso Form.MirrorDirTextBox.Text = mirror, "folders from the INI")
         Check(Form.TimeRadioButton.Checked AndAlso Form.TimeNumericUpDown.Value = 7 AndAlso Form.VersionNumericUpDown.Value = 3, "trigger, minutes and mirrors from the INI")
         Check(Form.StartButton.Enabled AndAlso Not Form.PauseButton.Enabled, "ready to start")
+        CloseForm()
+        Dim removed = Path.Combine(WorkDir, "removed")
+        WriteIni(removed, mirror, True, 3, False)
+        Form.Show()
+        Check(Form.N1MMDirTextBox.Text = removed AndAlso Form.MirrorDirTextBox.Text = mirror, "a removed source folder in the INI still opens the form")
     End Sub
 
     Public Sub StartSavesTheSettingsAndLocksTheControls()
