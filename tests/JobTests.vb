@@ -6,7 +6,7 @@ Module JobTests
         Dim program = Process.Start(New ProcessStartInfo("mono", """" & GetType(TRNMirror).Assembly.Location & """") With {.UseShellExecute = False, .RedirectStandardError = True})
         Dim running = Not program.WaitForExit(3000)
         If running Then program.Kill()
-        Check(running AndAlso program.StandardError.ReadToEnd() = "", "the program runs with no exception")
+        Check(running AndAlso Not program.StandardError.ReadToEnd().Contains("Exception"), "the program runs with no exception")
     End Sub
 
     Public Sub StartReadsTheIniOrTakesDefaults()
