@@ -238,14 +238,13 @@ Module TRNModule
         ' Splits the fully qualified file name to return the file name without the path
         Dim Pos As Integer
         Dim FilePrefix As String
-        Dim LocalFileName As String = FullPathFileName ' morph prescribed string into a doctored output
         ' For example, "C:\A\VT.TRN" gives "VT.TRN". A name with no backslash is returned
         ' unchanged.
-        Pos = LocalFileName.LastIndexOf("\")
+        Pos = FullPathFileName.LastIndexOf("\")
         If Pos < 0 Then ' no backslashes
-            FilePrefix = LocalFileName.Substring(0)
+            FilePrefix = FullPathFileName.Substring(0)
         Else
-            FilePrefix = LocalFileName.Substring(Pos + 1) ' drop all the sub-directory backslashes
+            FilePrefix = FullPathFileName.Substring(Pos + 1) ' drop all the sub-directory backslashes
         End If
         Return FilePrefix
     End Function
@@ -255,12 +254,11 @@ Module TRNModule
 
         Dim Pos As Integer
         Dim FilePrefix As String
-        Dim LocalFileName As String = FullPathFileName ' morph prescribed string into a doctored output
-        Pos = LocalFileName.LastIndexOf(Path.DirectorySeparatorChar)
+        Pos = FullPathFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If Pos < 0 Then
-            FilePrefix = LocalFileName.Substring(0)
+            FilePrefix = FullPathFileName.Substring(0)
         Else
-            FilePrefix = LocalFileName.Substring(Pos + 1) ' drop all the sub-description backslashes
+            FilePrefix = FullPathFileName.Substring(Pos + 1) ' drop all the sub-description backslashes
         End If
         ' The path is stripped first, so a dot in a folder name is ignored. For example, "a.b.TRN"
         ' gives "a.b".
@@ -279,14 +277,13 @@ Module TRNModule
     Public Function ResolveFileSuffix(ByVal FileName As String)
         Dim Pos As Integer
         Dim FileSuffix As String
-        Dim LocalFileName As String = FileName ' morph prescribed string into a doctored output
         ' Keeps the dot. For example, "VT.TRN" gives ".TRN", and a name with no dot comes back
         ' whole.
-        Pos = LocalFileName.LastIndexOf(".")
+        Pos = FileName.LastIndexOf(".")
         If Pos < 0 Then  ' no dots
-            FileSuffix = LocalFileName.Substring(0)
+            FileSuffix = FileName.Substring(0)
         Else
-            FileSuffix = LocalFileName.Substring(Pos)
+            FileSuffix = FileName.Substring(Pos)
         End If
         Return FileSuffix
     End Function
@@ -295,13 +292,12 @@ Module TRNModule
     Public Function ResolvePath(ByVal FullPathFileName As String)
         Dim Pos As Integer
         Dim DropDirectory As String
-        Dim LocalFileName As String = FullPathFileName ' morph prescribed string into a doctored output
         ' For example, "C:\Tools\trn.exe" gives "C:\Tools" with no trailing backslash.
-        Pos = LocalFileName.LastIndexOf(Path.DirectorySeparatorChar)
+        Pos = FullPathFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If Pos < 0 Then ' no backslashes
-            DropDirectory = LocalFileName.Substring(0)
+            DropDirectory = FullPathFileName.Substring(0)
         Else
-            DropDirectory = LocalFileName.Substring(0, Pos)
+            DropDirectory = FullPathFileName.Substring(0, Pos)
         End If
         Return DropDirectory
     End Function
