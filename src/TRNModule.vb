@@ -28,7 +28,7 @@ Module TRNModule
     Public Function ReadIniValue(ByRef INIpath As String, ByRef KEY As String, ByRef Variable As String) As String
         ' Routine Opens an INI file and returns the value for a specific variable within a specific key section.
         Dim FileN As Short
-        Dim Temp As String
+        Dim InputLine As String
         Dim Retval As String
         Dim KeysAreUsed As Boolean
         Dim LCaseLine As String
@@ -50,8 +50,8 @@ Module TRNModule
         ' Look for section identifiers and then
         ' compare key to section and variable to key variable
         Do While Not EOF(FileN)
-            Temp = LineInput(FileN) ' Read lines from the file until EOF    - Temp holds the initial case input, Lcaseline holds full lower case input from the INI file
-            LCaseLine = LCase(Temp)
+            InputLine = LineInput(FileN) ' Read lines from the file until EOF    - InputLine holds the initial case input, Lcaseline holds full lower case input from the INI file
+            LCaseLine = LCase(InputLine)
             ' Any line containing "[" anywhere ends the current section, and such a line is never
             ' returned as a value.
             If InStr(LCaseLine, "[") <> 0 Then ' Look for section identifier in lower case line
@@ -67,7 +67,7 @@ Module TRNModule
                 If InStr(LCaseLine, Variable & "=") = 1 Then ' = 1 means match at start of string, which we want
                     ' The value keeps its original case. For example, "Minutes=5" gives "5". An
                     ' empty string comes back when the entry is missing.
-                    Retval = Mid(Temp, 1 + Len(Variable & "="))
+                    Retval = Mid(InputLine, 1 + Len(Variable & "="))
                     ' Get rest of variable string after identifier =
                     FileClose(FileN) ' Close file
                     Return Retval ' Exit with the match
@@ -179,7 +179,7 @@ Module TRNModule
     End Sub
 
     Public Sub TRNFileManager(ByVal SourceFileName As String)
-        Dim MirrorDirLen As Integer
+        Dim LastBackslashPos As Integer
         Dim MirrorFileName As String
         Dim DropDirectory As String
         ' manage the backup copies
@@ -190,10 +190,10 @@ Module TRNModule
             VersionCountINI = VersionCountINI + 1 ' increment the version count for a new file name, but keep the last index if there was no change for an interval count
 
             ' establish the directory without any trailing backslash
-            MirrorDirLen = TRNMirror.MirrorDirTextBox.Text.LastIndexOf("\")
+            LastBackslashPos = TRNMirror.MirrorDirTextBox.Text.LastIndexOf("\")
             ' Only a trailing backslash is removed. For example, "G:\BACKUP\" becomes "G:\BACKUP".
-            If MirrorDirLen = TRNMirror.MirrorDirTextBox.Text.Length - 1 Then
-                DropDirectory = TRNMirror.MirrorDirTextBox.Text.Substring(0, MirrorDirLen)
+            If LastBackslashPos = TRNMirror.MirrorDirTextBox.Text.Length - 1 Then
+                DropDirectory = TRNMirror.MirrorDirTextBox.Text.Substring(0, LastBackslashPos)
             Else
                 DropDirectory = TRNMirror.MirrorDirTextBox.Text
             End If
@@ -237,16 +237,16 @@ Module TRNModule
     Public Function ResolveFileName(ByVal FullPathFileName As String)
         ' Splits the fully qualified file name to return the file name without the path
         Dim Pos As Integer
-        Dim FilePrefix As String
+        Dim FileNameOnly As String
         ' For example, "C:\A\VT.TRN" gives "VT.TRN". A name with no backslash is returned
         ' unchanged.
         Pos = FullPathFileName.LastIndexOf("\")
         If Pos < 0 Then ' no backslashes
-            FilePrefix = FullPathFileName.Substring(0)
+            FileNameOnly = FullPathFileName.Substring(0)
         Else
-            FilePrefix = FullPathFileName.Substring(Pos + 1) ' drop all the sub-directory backslashes
+            FileNameOnly = FullPathFileName.Substring(Pos + 1) ' drop all the sub-directory backslashes
         End If
-        Return FilePrefix
+        Return FileNameOnly
     End Function
 
     Public Function ResolveFilePrefix(ByVal FullPathFileName As String)
@@ -258,7 +258,7 @@ Module TRNModule
         If Pos < 0 Then
             FilePrefix = FullPathFileName.Substring(0)
         Else
-            FilePrefix = FullPathFileName.Substring(Pos + 1) ' drop all the sub-description backslashes
+            FilePrefix = FullPathFileName.Substring(Pos + 1) ' drop all the sub-directory backslashes
         End If
         ' The path is stripped first, so a dot in a folder name is ignored. For example, "a.b.TRN"
         ' gives "a.b".
@@ -291,15 +291,15 @@ Module TRNModule
 
     Public Function ResolvePath(ByVal FullPathFileName As String)
         Dim Pos As Integer
-        Dim DropDirectory As String
+        Dim DirectoryPath As String
         ' For example, "C:\Tools\trn.exe" gives "C:\Tools" with no trailing backslash.
         Pos = FullPathFileName.LastIndexOf(Path.DirectorySeparatorChar)
         If Pos < 0 Then ' no backslashes
-            DropDirectory = FullPathFileName.Substring(0)
+            DirectoryPath = FullPathFileName.Substring(0)
         Else
-            DropDirectory = FullPathFileName.Substring(0, Pos)
+            DirectoryPath = FullPathFileName.Substring(0, Pos)
         End If
-        Return DropDirectory
+        Return DirectoryPath
     End Function
 
 End Module
