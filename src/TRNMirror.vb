@@ -52,21 +52,21 @@ Public Class TRNMirror
     Dim Mydir As New FolderBrowserDialog
 
     ' keep the current TextBox content in a variable
-    Dim TestString As String = MirrorDirTextBox.Text
+    Dim LastGoodPath As String = MirrorDirTextBox.Text
 
     ' Display the dialog - this sets the DialogResult value on exit
     Me.DialogResult = Mydir.ShowDialog()
 
     If (Me.DialogResult = System.Windows.Forms.DialogResult.Cancel) Then
       ' If the user clicked Cancel, then restore the original value and exit
-      MirrorDirTextBox.Text = TestString
+      MirrorDirTextBox.Text = LastGoodPath
     Else
       ' User selected some destination directory other than the current directory
       If (Mydir.SelectedPath = N1MMDirTextBox.Text) Then
         ' Validate that directory paths are different and notify user of error
         MsgBox("Oops! Source directory and Destination directory must be different!")
         ' replace the bad path with last known good path
-        MirrorDirTextBox.Text = TestString
+        MirrorDirTextBox.Text = LastGoodPath
       Else ' both directories are fine. Save the path
         ' A plain string comparison, so paths that differ only in case or a trailing backslash
         ' count as different.
@@ -89,12 +89,12 @@ Public Class TRNMirror
     Dim Mydir As New FolderBrowserDialog
 
     ' keep the current TextBox content in a variable
-    Dim TestString As String = N1MMDirTextBox.Text
+    Dim LastGoodPath As String = N1MMDirTextBox.Text
     ' Display the dialog - this sets the DialogResult value on exit
     Me.DialogResult = Mydir.ShowDialog()
     If (Me.DialogResult = System.Windows.Forms.DialogResult.Cancel) Then
       ' If the user clicked Cancel, then restore the original value and exit
-      N1MMDirTextBox.Text = TestString
+      N1MMDirTextBox.Text = LastGoodPath
     Else
       ' A plain string comparison, so paths that differ only in case or a trailing backslash count
       ' as different.
@@ -102,7 +102,7 @@ Public Class TRNMirror
         ' Validate that directory paths are different and notify user of error
         MsgBox("Oops! Source directory and Destination directory must be different!")
         ' replace the bad path with last known good path
-        N1MMDirTextBox.Text = TestString
+        N1MMDirTextBox.Text = LastGoodPath
       Else
         N1MMDirTextBox.Text = Mydir.SelectedPath
       End If
